@@ -71,3 +71,8 @@ Public Class clsGraphics
         Return Extract(File, IconSize.Small)
     End Function
 End Class
+
+Public Enum IconSize
+    Small
+    Large
+End Enum

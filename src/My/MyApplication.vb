@@ -21,6 +21,9 @@ Partial Class MyApplication
         Dim m_blnEmail As Boolean = False
         Dim m_blnCancel As Boolean = False
 
+        ' Jobs that save into the temp folder need it to exist
+        System.IO.Directory.CreateDirectory(m_objSettings.m_strSaveTempPath)
+
         If My.Application.CommandLineArgs.Count > 0 Then
             m_blnCancel = True
         End If
