@@ -27,6 +27,7 @@ Public Class clsCompression
             m_objMemoryStream.Position = 0
             ReDim bytTemp(CInt(m_objMemoryStream.Length + 100))
             lngPos = ReadAllBytesFromStream(m_objMemoryStream, bytTemp)
+            ReDim Preserve bytTemp(lngPos - 1)
 
             If bytTemp.Length < bytData.Length Then
                 bytNewData = bytTemp

@@ -103,7 +103,7 @@ Public Class clsCrypto
     End Function
 
     Private Function FormatKey(ByVal strKey As String) As Byte()
-        'Key can be between 0 and 24 characters
+        'Key can be between 0 and 24 characters, characters beyond the 24th are not used
         'Triple DES works with bye arrays so convert the string to a byte stream and 
         'pad with default key if the supplied key is less than 24 characters long
         Dim bytKey() As Byte
@@ -113,7 +113,7 @@ Public Class clsCrypto
         Try
             bytTempKey = CType(m_bytDefaultKey.Clone, Byte())
             bytKey = objEncoding.GetBytes(strKey)
-            bytKey.CopyTo(bytTempKey, 0)
+            Array.Copy(bytKey, bytTempKey, Math.Min(bytKey.Length, bytTempKey.Length))
         Catch ex As Exception
             clsErrorHandler.ReportUnhandledError(ex.Source, ex.Message, ex.StackTrace)
             Return Nothing

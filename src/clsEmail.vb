@@ -87,6 +87,7 @@ Public Class clsEmail
                 'User can send email without attachment if they want
                 lngAnswer = MsgBox("Send anyway?", vbQuestion + vbYesNo, "Confirm Send")
                 If lngAnswer = vbNo Then
+                    blnSuccess = False
                     GoTo CleanUp
                 End If
             End If
@@ -192,6 +193,8 @@ CleanUp:
 
             'Add recipients based on recipient type
             For lngRecipientCount = 0 To strRecipient.Length - 1
+                ' An empty entry beside others, as a trailing or doubled ";" leaves, is skipped
+                If strRecipient.Length > 1 And strRecipient(CInt(lngRecipientCount)).Trim() = "" Then Continue For
                 'Create email address object
                 Dim objEmailAddress As System.Net.Mail.MailAddress = New System.Net.Mail.MailAddress(CStr(strRecipient(CInt(lngRecipientCount)).Trim()))
                 ' Recipient types other than the two constants add nothing.

@@ -28,8 +28,7 @@ Public Class clsFileAccess
         Dim strFilename As String = ""
 
         Try
-            ' Only a missing file returns Nothing. A read failure still returns the buffer as far
-            ' as it was filled.
+            ' A missing file or a read failure returns Nothing.
             If Not FileExists(strFilePath) Then
                 clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_FileNotFound)
                 a_bytFileData = Nothing
@@ -57,7 +56,9 @@ Public Class clsFileAccess
             fileStream.Close()
 
         Catch ex As Exception
+            If Not IsNothing(fileStream) Then fileStream.Close()
             clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_ReadFromDiskFailed)
+            a_bytFileData = Nothing
         End Try
 
 CleanUp:
@@ -120,6 +121,7 @@ CleanUp:
             fileStream.Close()
 
         Catch ex As Exception
+            If Not IsNothing(fileStream) Then fileStream.Close()
             ' An empty return is the only failure signal, so callers must treat "" as failed or
             ' cancelled.
             clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_WriteToDiskFailed)
@@ -158,7 +160,9 @@ CleanUp:
             fileStream.Close()
 
         Catch ex As Exception
+            If Not IsNothing(fileStream) Then fileStream.Close()
             clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_ReadFromDiskFailed)
+            a_bytFileData = Nothing
         End Try
 
 CleanUp:
@@ -224,6 +228,7 @@ CleanUp:
             fileStream.Close()
 
         Catch ex As Exception
+            If Not IsNothing(fileStream) Then fileStream.Close()
             clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_WriteToDiskFailed)
             strNewFilename = ""
             GoTo CleanUp
@@ -346,6 +351,8 @@ CleanUp:
         Try
             'Read in components of file name before the last . (period) separation
             strNewFilename = strOldFilename.Split(".")
+            ' A name with no period keeps the whole name
+            If strNewFilename.Length = 1 Then strCompleteFilename = strOldFilename & "."
             For lngNameCount = 0 To strNewFilename.Length - 2
                 strCompleteFilename = strCompleteFilename & strNewFilename(lngNameCount) & "."
             Next
@@ -400,10 +407,13 @@ CleanUp:
         Try
             'Delete all the temp files
             Dim objFile As System.IO.FileInfo
-            ' Deletes files only, not subfolders. A file that cannot be deleted ends the loop
-            ' silently and leaves the remaining files in place.
+            ' Deletes files only, not subfolders. A file that cannot be deleted is left in place
+            ' and the loop goes on with the remaining files.
             For Each objFile In objDirectory.GetFiles
-                objFile.Delete()
+                Try
+                    objFile.Delete()
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
         End Try

@@ -21,6 +21,9 @@ Public Class clsGraphics
         ByVal uFlags As Int32) _
         As Int32
 
+    'Frees the icon handle that SHGetFileInfo hands over
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+
     ''' <summary>
     ''' The field order and the fixed 260 and 80 character sizes must match the native SHFILEINFO
     ''' layout, because Marshal.SizeOf(shi) is passed as the buffer size.
@@ -53,11 +56,14 @@ Public Class clsGraphics
                 uFlags = SHGFI_ICON Or SHGFI_SMALLICON
         End Select
 
-        ' The return value is ignored, so on failure hIcon stays zero. SHGFI_USEFILEATTRIBUTES is
-        ' not passed, so File must be an existing path.
+        ' The return value is ignored, so on failure hIcon stays zero and Nothing is returned.
+        ' SHGFI_USEFILEATTRIBUTES is not passed, so File must be an existing path.
         SHGetFileInfo(File, 0, shi, Marshal.SizeOf(shi), uFlags)
+        If shi.hIcon = IntPtr.Zero Then Return Nothing
 
-        ico = Icon.FromHandle(shi.hIcon)
+        ' FromHandle does not own the handle, so the icon is copied and the handle freed
+        ico = CType(Icon.FromHandle(shi.hIcon).Clone(), Icon)
+        DestroyIcon(shi.hIcon)
 
         Return ico
 

@@ -112,6 +112,7 @@ Public Class clsSecure
                         'Show The Send Form
                         '
                         frmEmail.ShowDialog()
+                        frmEmail.Dispose()
                     Case clsSettings.c_MAIL_OUTLOOK2003
                         '
                         'Used The SecureFileOptions Outlook Function
@@ -246,6 +247,7 @@ __MAIL_ERROR:
                         'Show The Send Form
                         '
                         frmEmail.ShowDialog()
+                        frmEmail.Dispose()
                     Case clsSettings.c_MAIL_OUTLOOK2003
                         '
                         'Send Through Outlook

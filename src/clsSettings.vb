@@ -201,7 +201,7 @@ __RETURN_FALSE:
 
         ' Specify null to write out text by default
         Dim enc As System.Text.Encoding = Nothing
-        Dim out As XmlTextWriter
+        Dim out As XmlTextWriter = Nothing
         Try
 
             '
@@ -323,6 +323,11 @@ __RETURN_FALSE:
             out.Close()
 
         Catch innerException As Exception
+            ' Closing flushes again and can fail for the same reason, the handle is freed anyway
+            Try
+                If Not IsNothing(out) Then out.Close()
+            Catch closeException As Exception
+            End Try
             GoTo __FILE_SAVE_SETTINGS_ERROR
         End Try
 __RETURN_BLN_RETURN_VALUE:
@@ -335,7 +340,7 @@ __FILE_SAVE_SETTINGS_ERROR:
     Public Function LoadXMLSettings() As Boolean
         Dim blnReturnValue As Boolean = True
         Dim strNodeName As String
-        Dim objReader As XmlTextReader
+        Dim objReader As XmlTextReader = Nothing
 
         Try
             '
@@ -435,6 +440,7 @@ __FILE_SAVE_SETTINGS_ERROR:
             'Everything Went Well
             '
         Catch innerException As Exception
+            If Not IsNothing(objReader) Then objReader.Close()
             GoTo __ERROR_LOADING_XML
         End Try
 __RETURN_BLN_RETURN_VALUE:

@@ -118,6 +118,8 @@ Public Class frmEmail
 
             If astrEmails.Length > 0 Then
                 For lngIndex = 0 To astrEmails.Length - 1
+                    ' An empty entry beside others, as a trailing or doubled ";" leaves, is skipped
+                    If astrEmails.Length > 1 And astrEmails(lngIndex).Trim = "" Then Continue For
                     blnValidationResult = clsErrorHandler.IsValidEmail(astrEmails(lngIndex).Trim)
 
                     ' exit the loop as soon as one mail is invalid
@@ -156,6 +158,8 @@ Public Class frmEmail
             Else
                 If astrEmails.Length > 0 Then
                     For lngIndex = 0 To astrEmails.Length - 1
+                        ' An empty entry beside others, as a trailing or doubled ";" leaves, is skipped
+                        If astrEmails.Length > 1 And astrEmails(lngIndex).Trim = "" Then Continue For
                         blnValidationResult = clsErrorHandler.IsValidEmail(astrEmails(lngIndex).Trim)
 
                         ' exit the loop as soon as one mail is invalid

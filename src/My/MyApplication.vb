@@ -67,7 +67,7 @@ Partial Class MyApplication
                     If m_objSettings.m_blnRegistered Or m_objSettings.m_lngTrialDaysRemaining > 0 Then
                         If m_objSettings.m_intMailClient = 0 And IsNothing(m_objSettings.m_strSMTPHost) Then
                             m_lngResult = MsgBox("Before you can send files via email you must configure you email settings." & vbNewLine &
-                                "Would you like to do this now?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical,
+                                "Would you like to do this now?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo,
                                 "No Mail Server Specified")
                             If m_lngResult = vbYes Then
                                 m_blnCancel = False

@@ -44,6 +44,32 @@ Public Class SecureTests
         Assert.Equal("", objSecure.UnsecureFile(strSecured, True, False, False, False))
         Assert.Equal({"SybeFen - Decryption Failed"}, m_objBoxes.Titles)
         Assert.False(File.Exists(WinPath("plan.txt")))
+
+        ' A phrase longer than 24 characters secures and restores as well
+        m_objSettings.m_strEncryptionPhrase1 = "a pass phrase longer than twenty-four characters"
+        strSecured = objSecure.SecureFile(MakeFile("long.txt", TextBytes()), True, False, False, False)
+        File.Delete(WinPath("long.txt"))
+        Assert.Equal(WinPath("long.txt"), objSecure.UnsecureFile(strSecured, True, False, False, False))
+        Assert.Equal(TextBytes(), File.ReadAllBytes(WinPath("long.txt")))
+        Assert.Single(m_objBoxes.Titles)
+    End Sub
+
+    <Fact>
+    Public Sub SecureWritesNothingWhenTheFileCannotBeRead()
+        Dim strOriginal As String = MakeFile("open.txt", TextBytes())
+        ' Another program holds the file open and shares it with no one
+        Using objOpen As New FileStream(strOriginal, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Assert.Equal("", New clsSecure().SecureFile(strOriginal, True, False, False, False))
+        End Using
+        Assert.Equal({"SybeFen - Unable To Read File"}, m_objBoxes.Titles)
+        Assert.False(File.Exists(WinPath("open.secure")))
+    End Sub
+
+    <Fact>
+    Public Sub CompressedDataEndsWithTheGzipTrailer()
+        Dim bytCompressed As Byte() = New clsCompression().Compress(TextBytes())
+        ' A gzip stream ends with the length of the data it holds, nothing follows it
+        Assert.Equal(TextBytes().Length, BitConverter.ToInt32(bytCompressed, bytCompressed.Length - 4))
     End Sub
 
     <Fact>
