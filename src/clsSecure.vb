@@ -147,11 +147,11 @@ __NOTHING_ERROR:
         strSecuredPath = ""
         GoTo __RETURN_SECURED_PATH
 __ENCRYPTION_ERROR:
-        clsErrorHandler.ReportHandledError(1004)
+        clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_EncryptionFailed)
         strSecuredPath = ""
         GoTo __RETURN_SECURED_PATH
 __MAIL_ERROR:
-        clsErrorHandler.ReportHandledError(1012)
+        clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_Outlook2003MailFailed)
         strSecuredPath = ""
         GoTo __RETURN_SECURED_PATH
     End Function
@@ -285,11 +285,11 @@ __NOTHING_ERROR:
         strSecureData = ""
         GoTo __RETURN_SECURE_DATA
 __DECRYPTION_ERROR:
-        clsErrorHandler.ReportHandledError(1003)
+        clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_DecryptionFailed)
         strSecureData = ""
         GoTo __RETURN_SECURE_DATA
 __MAIL_ERROR:
-        clsErrorHandler.ReportHandledError(1012)
+        clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_Outlook2003MailFailed)
         strSecureData = ""
         GoTo __RETURN_SECURE_DATA
     End Function

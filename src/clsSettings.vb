@@ -70,7 +70,7 @@ Public Class clsSettings
         Exit Sub
 __GO_DEFAULT_SETUP:
         LoadDefaultSettings()
-        clsErrorHandler.ReportHandledError(1020)
+        clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_SettingXMLLoadFailed)
     End Sub
 
     Private Sub LoadLK()

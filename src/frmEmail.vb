@@ -33,7 +33,7 @@ Public Class frmEmail
             Else
                 ' We should NOT get here, due to isValidEmail running during the onValidating event
                 ' Means that we have a problem with the isValidEmail function
-                clsErrorHandler.ReportHandledError(1015)
+                clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_MailFormInvalid)
             End If
 
         Catch exUnhandled As Exception
@@ -87,13 +87,13 @@ Public Class frmEmail
 
         Try
             ' The file is checked at click time, so one removed since the form loaded reports
-            ' error 1014 instead of being started.
+            ' mc_ERR_MailAttachmentNotFound instead of being started.
             blnSuccess = clsFileAccess.FileExists(m_objEmail.m_strAttachmentPath)
 
             If blnSuccess Then
                 System.Diagnostics.Process.Start(m_objEmail.m_strAttachmentPath)
             Else
-                clsErrorHandler.ReportHandledError(1014)
+                clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_MailAttachmentNotFound)
             End If
 
         Catch exUnhandled As Exception

@@ -65,7 +65,7 @@ Partial Class MyApplication
                     End If
                 ElseIf m_blnEmail Then
                     If m_objSettings.m_blnRegistered Or m_objSettings.m_lngTrialDaysRemaining > 0 Then
-                        If m_objSettings.m_intMailClient = 0 And IsNothing(m_objSettings.m_strSMTPHost) Then
+                        If m_objSettings.m_intMailClient = clsSettings.c_MAIL_SMTP And IsNothing(m_objSettings.m_strSMTPHost) Then
                             m_lngResult = MsgBox("Before you can send files via email you must configure you email settings." & vbNewLine &
                                 "Would you like to do this now?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo,
                                 "No Mail Server Specified")
