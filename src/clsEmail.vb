@@ -66,8 +66,8 @@ Public Class clsEmail
 
             'Define from and reply addresses - Not really needed,
             'because replay address=from.
-            Dim obFrom As New System.Net.Mail.MailAddress(m_objSettings.m_strSMTPFromAddress)
-            objMessage.From = obFrom
+            Dim objFrom As New System.Net.Mail.MailAddress(m_objSettings.m_strSMTPFromAddress)
+            objMessage.From = objFrom
             Dim objReplyTo As New System.Net.Mail.MailAddress(m_objSettings.m_strSMTPReplyAddress)
             objMessage.ReplyTo = objReplyTo
 

@@ -17,7 +17,7 @@ Public Class clsGraphics
         ByVal pszPath As String, _
         ByVal dwFileAttributes As Int32, _
         ByRef psfi As SHFILEINFO, _
-        ByVal ByValcbFileInfo As Int32, _
+        ByVal cbFileInfo As Int32, _
         ByVal uFlags As Int32) _
         As Int32
 

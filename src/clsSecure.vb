@@ -28,8 +28,8 @@ Public Class clsSecure
         '
         Dim bytData() As Byte
         Dim strSecuredPath As String = ""
-        Dim frmEmail As frmEmail
-        Dim clsEmail As clsEmail
+        Dim frmSend As frmEmail
+        Dim objEmail As clsEmail
         Dim blnMailSent As Boolean = True
         Dim strAbsoluteAttachmentPath As String = ""
         Dim strNewFilename As String = ""
@@ -94,8 +94,8 @@ Public Class clsSecure
             If strSecuredPath = "" Then GoTo __NOTHING_ERROR
 
             If blnSendEmail = True Then
-                clsEmail = New clsEmail
-                clsEmail.m_strAttachmentPath = strSecuredPath
+                objEmail = New clsEmail
+                objEmail.m_strAttachmentPath = strSecuredPath
 
                 '
                 'Verify Mail Client Option
@@ -106,23 +106,23 @@ Public Class clsSecure
                         '
                         'Make A New Instance Of The Send Form
                         '
-                        frmEmail = New frmEmail(clsEmail)
+                        frmSend = New frmEmail(objEmail)
 
                         '
                         'Show The Send Form
                         '
-                        frmEmail.ShowDialog()
-                        frmEmail.Dispose()
+                        frmSend.ShowDialog()
+                        frmSend.Dispose()
                     Case clsSettings.c_MAIL_OUTLOOK2003
                         '
                         'Used The SecureFileOptions Outlook Function
                         '
-                        blnMailSent = clsEmail.SendOutlook2003Mail(False)
+                        blnMailSent = objEmail.SendOutlook2003Mail(False)
                         '
                         'This Happens on Access Denied Bug (workaround)
                         '
                         If blnMailSent = False Then
-                            blnMailSent = clsEmail.SendOutlook2003Mail(True)
+                            blnMailSent = objEmail.SendOutlook2003Mail(True)
                         End If
                         If blnMailSent = False Then
                             GoTo __MAIL_ERROR
@@ -166,9 +166,9 @@ __MAIL_ERROR:
         '
         Dim bytData As Byte()
         Dim bytTempData As Byte()
-        Dim strSecureData As String = ""
-        Dim frmEmail As frmEmail
-        Dim clsEmail As clsEmail
+        Dim strUnsecuredPath As String = ""
+        Dim frmSend As frmEmail
+        Dim objEmail As clsEmail
         Dim blnMailSent As Boolean = True
 
         Try
@@ -222,18 +222,18 @@ __MAIL_ERROR:
             '5)Write The File With Right Extension
             '
             If blnUseTempPath = True Then
-                strSecureData = m_clsFileAccess.WriteFileToDisk2(m_objSettings.m_strSaveTempPath, bytData, blnConfirmOverwrite)
+                strUnsecuredPath = m_clsFileAccess.WriteFileToDisk2(m_objSettings.m_strSaveTempPath, bytData, blnConfirmOverwrite)
             Else
-                strSecureData = m_clsFileAccess.WriteFileToDisk2(clsFileAccess.GetDirectoryFromPath(strOriginalPath), bytData, blnConfirmOverwrite)
+                strUnsecuredPath = m_clsFileAccess.WriteFileToDisk2(clsFileAccess.GetDirectoryFromPath(strOriginalPath), bytData, blnConfirmOverwrite)
             End If
             '
             '6)Make Sure We got An Absolute Path From The File-writing Function
             '
-            If strSecureData = "" Then GoTo __NOTHING_ERROR
+            If strUnsecuredPath = "" Then GoTo __NOTHING_ERROR
 
             If blnSendEmail = True Then
-                clsEmail = New clsEmail
-                clsEmail.m_strAttachmentPath = strSecureData
+                objEmail = New clsEmail
+                objEmail.m_strAttachmentPath = strUnsecuredPath
 
                 Select Case m_objSettings.m_intMailClient
 
@@ -241,24 +241,24 @@ __MAIL_ERROR:
                         '
                         'Make A New Instance Of The Send Form
                         '
-                        frmEmail = New frmEmail(clsEmail)
+                        frmSend = New frmEmail(objEmail)
 
                         '
                         'Show The Send Form
                         '
-                        frmEmail.ShowDialog()
-                        frmEmail.Dispose()
+                        frmSend.ShowDialog()
+                        frmSend.Dispose()
                     Case clsSettings.c_MAIL_OUTLOOK2003
                         '
                         'Send Through Outlook
                         '
-                        blnMailSent = clsEmail.SendOutlook2003Mail(False)
+                        blnMailSent = objEmail.SendOutlook2003Mail(False)
 
                         '
                         'This Happens on Access Denied Bug (workaround)
                         '
                         If blnMailSent = False Then
-                            blnMailSent = clsEmail.SendOutlook2003Mail(True)
+                            blnMailSent = objEmail.SendOutlook2003Mail(True)
                         End If
 
                         If blnMailSent = False Then
@@ -273,24 +273,24 @@ __MAIL_ERROR:
             'Run The Unsecured File if Specified
             '
             If blnOpenFile = True Then
-                System.Diagnostics.Process.Start(strSecureData)
+                System.Diagnostics.Process.Start(strUnsecuredPath)
             End If
         Catch innerException As Exception
             clsErrorHandler.ReportUnhandledError(innerException.Source, innerException.Message, innerException.StackTrace)
             GoTo __NOTHING_ERROR
         End Try
-__RETURN_SECURE_DATA:
-        Return strSecureData
+__RETURN_UNSECURED_PATH:
+        Return strUnsecuredPath
 __NOTHING_ERROR:
-        strSecureData = ""
-        GoTo __RETURN_SECURE_DATA
+        strUnsecuredPath = ""
+        GoTo __RETURN_UNSECURED_PATH
 __DECRYPTION_ERROR:
         clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_DecryptionFailed)
-        strSecureData = ""
-        GoTo __RETURN_SECURE_DATA
+        strUnsecuredPath = ""
+        GoTo __RETURN_UNSECURED_PATH
 __MAIL_ERROR:
         clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_Outlook2003MailFailed)
-        strSecureData = ""
-        GoTo __RETURN_SECURE_DATA
+        strUnsecuredPath = ""
+        GoTo __RETURN_UNSECURED_PATH
     End Function
 End Class
