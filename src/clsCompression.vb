@@ -54,7 +54,6 @@ Public Class clsCompression
         Dim m_objMemoryStream As New MemoryStream()
         Dim bytRaw() As Byte
         Dim bytNewData() As Byte
-        Dim lngPos As Integer = 0
 
         Try
             'Write bytes to a memory stream

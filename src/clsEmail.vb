@@ -12,9 +12,9 @@ Public Class clsEmail
     Public m_strBody As String = ""
     Public m_strAttachmentPath As String = ""
 
-    Public m_blnToValidationPassed = False
-    Public m_blnCCValidationPassed = False
-    Public m_blnSubjectValidationPassed = False
+    Public m_blnToValidationPassed As Boolean = False
+    Public m_blnCCValidationPassed As Boolean = False
+    Public m_blnSubjectValidationPassed As Boolean = False
 
     Private Const mc_lngRecipientTO As Integer = 1
     Private Const mc_lngRecipientCC As Integer = 2
@@ -24,7 +24,7 @@ Public Class clsEmail
     ' ========================================================================
     ' = Send email using SMTP. The body is sent as plain text.
     ' ========================================================================
-    Public Function SendSMTPMail()
+    Public Function SendSMTPMail() As Boolean
         Dim blnSuccess As Boolean = True
         Dim lngAnswer As Long
         Dim objAttachment As System.Net.Mail.Attachment
@@ -45,7 +45,7 @@ Public Class clsEmail
             objSmtp.Credentials = objCredentials
 
             'Add email recipients
-            blnSuccess = CBool(AddRecipients(mc_lngRecipientTO, m_strTo, objMessage))
+            blnSuccess = AddRecipients(mc_lngRecipientTO, m_strTo, objMessage)
             ' An empty or malformed TO list stops here before anything is sent. The partly filled
             ' message is discarded in CleanUp.
             If blnSuccess = False Then
@@ -56,7 +56,7 @@ Public Class clsEmail
             ' CC is optional, so only a non-empty box is parsed. Splitting "" would give one empty
             ' address and fail the send.
             If m_strCC <> "" Then
-                blnSuccess = CBool(AddRecipients(mc_lngRecipientCC, m_strCC, objMessage))
+                blnSuccess = AddRecipients(mc_lngRecipientCC, m_strCC, objMessage)
                 If blnSuccess = False Then
                     clsErrorHandler.ReportHandledError(clsErrorHandler.mc_ERR_SMTPMailAddCCFailed)
                     blnSuccess = False
@@ -182,7 +182,7 @@ CleanUp:
     ' ========================================================================
     Private Function AddRecipients(ByVal lngRecipientType As Long, _
                                    ByVal strAddresses As String, _
-                                   ByVal objMessage As System.Net.Mail.MailMessage) As Object
+                                   ByVal objMessage As System.Net.Mail.MailMessage) As Boolean
         Dim blnSuccess As Boolean = True
         Dim strRecipient() As String
         Dim lngRecipientCount As Long
@@ -196,7 +196,7 @@ CleanUp:
                 ' An empty entry beside others, as a trailing or doubled ";" leaves, is skipped
                 If strRecipient.Length > 1 And strRecipient(CInt(lngRecipientCount)).Trim() = "" Then Continue For
                 'Create email address object
-                Dim objEmailAddress As System.Net.Mail.MailAddress = New System.Net.Mail.MailAddress(CStr(strRecipient(CInt(lngRecipientCount)).Trim()))
+                Dim objEmailAddress As System.Net.Mail.MailAddress = New System.Net.Mail.MailAddress(strRecipient(CInt(lngRecipientCount)).Trim())
                 ' Recipient types other than the two constants add nothing.
                 Select Case lngRecipientType
                     Case mc_lngRecipientTO
@@ -210,7 +210,6 @@ CleanUp:
             blnSuccess = False
         End Try
 
-        ' The result is returned as an Object holding a Boolean, so callers convert it with CBool.
         Return blnSuccess
     End Function
 

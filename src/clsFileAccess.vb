@@ -73,7 +73,6 @@ CleanUp:
     ' ========================================================================
     Public Function WriteFileToDisk1(ByVal strFilePath As String, ByVal strFileName As String, ByVal a_bytFileData() As Byte, ByVal blnConfirmOverwrite As Boolean) As String
         Dim strNewFilename As String = ""
-        Dim blnWriteFailed As Boolean = True
         Dim strFullPath As String
         Dim lngAnswer As Integer
         Dim fileStream As FileStream = Nothing
@@ -144,7 +143,6 @@ CleanUp:
         Dim a_bytFileData() As Byte = Nothing
         Dim lngBytesRead As Long = 0
         Dim fileStream As FileStream = Nothing
-        Dim strFilename As String = ""
 
         Try
             If Not FileExists(strFilePath) Then
@@ -179,7 +177,7 @@ CleanUp:
     Public Function WriteFileToDisk2(ByVal strFilePath As String, ByVal a_bytFileData() As Byte, ByVal blnConfirmOverwrite As Boolean) As String
         ' Expects a buffer from ReadFileFromDisk1, with the name in bytes 0 to 255. It writes
         ' Length - 256 bytes starting at index 255, so a 1256-byte buffer gives a 1000-byte file.
-        Dim strNewFilename As String = "", blnWriteFailed As Boolean = True
+        Dim strNewFilename As String = ""
         Dim strOriginalFilename As String = "", strFullPath As String
         Dim fileStream As FileStream = Nothing
         Dim lngAnswer As Integer

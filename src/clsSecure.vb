@@ -31,7 +31,6 @@ Public Class clsSecure
         Dim frmSend As frmEmail
         Dim objEmail As clsEmail
         Dim blnMailSent As Boolean = True
-        Dim strAbsoluteAttachmentPath As String = ""
         Dim strNewFilename As String = ""
 
         Try

@@ -14,8 +14,7 @@ Public Class frmEmail
             txtBody.Focus()
 
             ' Sending goes ahead only when both flags are True.
-            If Not (m_objEmail.m_blnToValidationPassed = False) AndAlso _
-                Not (m_objEmail.m_blnCCValidationPassed = False) Then
+            If m_objEmail.m_blnToValidationPassed AndAlso m_objEmail.m_blnCCValidationPassed Then
 
                 m_objEmail.m_strTo = txtTo.Text
                 m_objEmail.m_strCC = txtCC.Text
@@ -62,7 +61,6 @@ Public Class frmEmail
     End Sub
 
     Private Sub frmEmail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim blnSuccess As Boolean = False
 
         Try
 

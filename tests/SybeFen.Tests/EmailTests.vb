@@ -80,11 +80,11 @@ Public Class EmailTests
         Using objServer As New SmtpServer
             PointAtServer(objServer.Port)
             Dim objEmail As New clsEmail With {.m_strAttachmentPath = MakeFile("budget.secure", TextBytes())}
-            Assert.False(CBool(objEmail.SendSMTPMail()))
+            Assert.False(objEmail.SendSMTPMail())
             Assert.Equal({"SybeFen - Error Adding Recipients"}, m_objBoxes.Titles)
 
             objEmail.m_strTo = "ann@example.com"
-            Assert.True(CBool(objEmail.SendSMTPMail()))
+            Assert.True(objEmail.SendSMTPMail())
             Dim strMessage As String = objServer.Received()
             Assert.Equal(1, Split(strMessage, "END MESSAGE").Length - 1)
             Assert.DoesNotContain("Cc:", strMessage)
