@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 3: a secured copy in the temp folder, mailed through Outlook's stand-in or by SMTP to the
+''' A secured copy in the temp folder, mailed through Outlook's stand-in or by SMTP to the
 ''' aiosmtpd stand-in.
 ''' </summary>
 Public Class EmailTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 5 and 6: the Options window saves byeshift.xml and the next start reads it back; the
+''' The Options window saves byeshift.xml and the next start reads it back; the
 ''' Register tab checks a licence key.
 ''' </summary>
 Public Class OptionsTests

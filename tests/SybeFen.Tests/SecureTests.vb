@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 1, 2, 4 and 7: securing and restoring files through clsSecure, as the start calls it.
+''' Securing and restoring files through clsSecure, as the start calls it.
 ''' </summary>
 Public Class SecureTests
     Inherits ProgramTest
